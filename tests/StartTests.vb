@@ -20,4 +20,13 @@ Public Class StartTests
             End Sub)
         Assert.True(shown.IsDisposed)
     End Sub
+
+    <Fact>
+    Sub TheProductPageLinkDisregardsAFailedStart()
+        Run(Sub(main As EasyViewDownloader.frmMain)
+                GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
+                    Invoke(main.lblWebsite, {New LinkLabelLinkClickedEventArgs(main.lblWebsite.Links(0))})
+                main.cmdCancel.PerformClick()
+            End Sub)
+    End Sub
 End Class

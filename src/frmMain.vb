@@ -29,23 +29,23 @@ Public Class frmMain
             Select Case cboDownload.SelectedIndex
                 Case 0
                     'Version 3
-                    SourceURL = "http://www.software-vendor.example/DL_files/EasyView/3/EasyView_3_Setup.msi"
+                    SourceURL = "https://www.software-vendor.example/DL_files/EasyView/3/EasyView_3_Setup.msi"
                     filename = "EasyView_3_Setup.msi"
                 Case 1
                     'Terminal Server Version 3
-                    SourceURL = "http://www.software-vendor.example/DL_files/EasyViewTS/3/EasyViewTS_3_Setup.msi"
+                    SourceURL = "https://www.software-vendor.example/DL_files/EasyViewTS/3/EasyViewTS_3_Setup.msi"
                     filename = "EasyViewTS_3_Setup.msi"
                 Case 2
                     ' Version 2
-                    SourceURL = "http://www.software-vendor.example/DL_files/EasyView/2/EasyView_2.1_Setup.exe"
+                    SourceURL = "https://www.software-vendor.example/DL_files/EasyView/2/EasyView_2.1_Setup.exe"
                     filename = "EasyView_2_Setup.exe"
                 Case 3
                     ' Version 1
-                    SourceURL = "http://www.software-vendor.example/DL_files/EasyView/1/EasyView_1_Setup.exe"
+                    SourceURL = "https://www.software-vendor.example/DL_files/EasyView/1/EasyView_1_Setup.exe"
                     filename = "EasyView_1_Setup.exe"
                 Case Else
                     'Version 3 is default
-                    SourceURL = "http://www.software-vendor.example/DL_files/EasyView/3/EasyView_3_Setup.msi"
+                    SourceURL = "https://www.software-vendor.example/DL_files/EasyView/3/EasyView_3_Setup.msi"
                     filename = "EasyView_3_Setup.msi"
             End Select
 
@@ -61,16 +61,16 @@ Public Class frmMain
                 End If
 
                 If .ShowDialog() <> Windows.Forms.DialogResult.Cancel Then
-                    My.Computer.Network.DownloadFile(SourceURL, .FileName, "", "", True, 100, True)
-                End If
+                    My.Computer.Network.DownloadFile(SourceURL, .FileName, "", "", True, 100000, True)
 
-                ' Advise the user
-                If My.Computer.FileSystem.FileExists(.FileName) Then
-                    If MessageBox.Show("The file download is complete." & Chr(13) & Chr(10) & "Would you like to start the installation now?", "", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
-                        ' Automatically start the installation if the user wishes
-                        System.Diagnostics.Process.Start(.FileName)
+                    ' Advise the user
+                    If My.Computer.FileSystem.FileExists(.FileName) Then
+                        If MessageBox.Show("The file download is complete." & Chr(13) & Chr(10) & "Would you like to start the installation now?", "", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
+                            ' Automatically start the installation if the user wishes
+                            System.Diagnostics.Process.Start(.FileName)
+                        End If
+
                     End If
-
                 End If
 
                 ' Close this application 

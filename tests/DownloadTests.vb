@@ -7,11 +7,6 @@ Public Class DownloadTests
 
     ReadOnly saved As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
 
-    ' The program allows 100 ms for the answer; a first request in a cold Mono process can take longer.
-    Shared Sub New()
-        Call New WebClient().DownloadData("http://www.software-vendor.example/DL_files/EasyView/1/EasyView_1_Setup.exe")
-    End Sub
-
     Shared Function Choose(version As Integer) As Action(Of Form)
         Return Sub(main As frmMain)
                    main.cboDownload.SelectedIndex = version

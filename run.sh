@@ -9,7 +9,8 @@ cd "$(dirname "$0")"
 [ "$(id -u)" = 0 ] || sudo=sudo
 command -v mono >/dev/null && command -v xvfb-run >/dev/null && command -v curl >/dev/null && command -v openssl >/dev/null ||
   { $sudo apt-get update -qq && DEBIAN_FRONTEND=noninteractive $sudo apt-get install -y -qq mono-complete xvfb curl openssl >/dev/null; }
-for project in src stubs/Server stubs/Setup ${1:+tests}; do dotnet build -nologo -v q $project; done
+if [ "$1" = test ]; then main=tests run="dotnet test --no-build tests"; else main=src run="mono src/bin/Debug/net48/EasyViewDownloader.exe"; fi
+for project in $main stubs/Server stubs/Setup; do dotnet build -nologo -v q $project; done
 port=${PORT:-8765} tls=$PWD/stubs/tls host=www.software-vendor.example
 [ -f $tls/site.pfx ] || { mkdir -p $tls && openssl req -x509 -newkey rsa:2048 -nodes -days 3650 -subj /CN=$host \
   -addext subjectAltName=DNS:$host -addext basicConstraints=critical,CA:FALSE -keyout $tls/site.key -out $tls/site.pem 2>/dev/null &&
@@ -18,6 +19,5 @@ port=${PORT:-8765} tls=$PWD/stubs/tls host=www.software-vendor.example
 mono stubs/Server/bin/Debug/net48/Server.exe stubs/site $port $tls/site.pfx & trap "kill $!" EXIT
 export http_proxy=http://127.0.0.1:$port https_proxy=http://127.0.0.1:$port XDG_CONFIG_HOME=$tls
 until curl -sfo /dev/null --cacert $tls/site.pem https://$host/DL_files/EasyView/1/EasyView_1_Setup.exe; do sleep 0.2; done
-if [ "$1" = test ]; then run="dotnet test --no-build tests"; else run="mono src/bin/Debug/net48/EasyViewDownloader.exe"; fi
 [ -n "$DISPLAY" ] || run="xvfb-run -a $run"
 $run

@@ -65,7 +65,7 @@ Public Class frmMain
 
                     ' Advise the user
                     If My.Computer.FileSystem.FileExists(.FileName) Then
-                        If MessageBox.Show("The file download is complete." & Chr(13) & Chr(10) & "Would you like to start the installation now?", "", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
+                        If MessageBox.Show("The file download is complete." & vbCrLf & "Would you like to start the installation now?", "", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.Yes Then
                             ' Automatically start the installation if the user wishes
                             System.Diagnostics.Process.Start(.FileName)
                         End If
